@@ -41,7 +41,21 @@ Public Module DTB
     ''' One client is shared by every call in this module and is public. It uses the system proxy
     ''' with the logged-on user's default credentials.
     ''' </summary>
-    Public ReadOnly client As New HttpClient(handler)
+    Public ReadOnly client As New HttpClient(New ServerSetting With {.InnerHandler = handler})
+
+    ''' <summary>
+    ''' The setting WINTAGENTER_SERVER (for example http://127.0.0.1:8087) replaces the scheme and
+    ''' host of every address called here. Unset, the addresses stay as they are.
+    ''' </summary>
+    Private Class ServerSetting
+        Inherits DelegatingHandler
+
+        Protected Overrides Function SendAsync(request As HttpRequestMessage, cancellationToken As Threading.CancellationToken) As Task(Of HttpResponseMessage)
+            Dim server = Environment.GetEnvironmentVariable("WINTAGENTER_SERVER")
+            If Not String.IsNullOrEmpty(server) Then request.RequestUri = New Uri(New Uri(server), request.RequestUri.PathAndQuery)
+            Return MyBase.SendAsync(request, cancellationToken)
+        End Function
+    End Class
 
 
     ''' <summary>
@@ -220,10 +234,10 @@ Public Module DTB
                 Return New VerifyResponseLicence With {.status = "error", .error = responseBody, .licence = Nothing}
             Else
                 Dim live = JsonConvert.DeserializeObject(Of VerifyResponseLicence)(responseBody)
-                ' The numeric id_product is cast onto Licence.LicenceList and stored in klic. A
+                ' The numeric id_product is cast onto Licence.LicenceList and stored in ko. A
                 ' missing licence or an empty id_product throws here, and the catch turns that
                 ' into an error response.
-                live.licence.klic = CType(live.licence.id_product.Value, Licence.LicenceList)
+                live.licence.ko = CType(live.licence.id_product.Value, Licence.LicenceList)
                 Return live
             End If
         Catch ex As Exception

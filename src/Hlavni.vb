@@ -49,14 +49,14 @@ Public Module Hlavni
                     .licence_box_1.Enabled = False
                     .email_2.Text = MyLicence.email
                     .Login_box.Enabled = False
-                Case Licence.LicenceList.Silber
+                Case Licence.LicenceList.Basic
                     .t_no_license.Visible = False
                     .pn_CreateLogin.Enabled = True
                     .licence_box_1.Enabled = False
                     .licence_box_2.Enabled = False
                     .email_3.Text = MyLicence.email
                     .Login_box.Enabled = True
-                Case Licence.LicenceList.Gold
+                Case Licence.LicenceList.Flex
                     .t_no_license.Visible = False
                     .pn_CreateLogin.Enabled = True
                     .licence_box_1.Enabled = False
@@ -64,7 +64,7 @@ Public Module Hlavni
                     .licence_box_3.Enabled = False
                     .email_4.Text = MyLicence.email
                     .Login_box.Enabled = True
-                Case Licence.LicenceList.Diamant
+                Case Licence.LicenceList.Business
                     .t_no_license.Visible = False
                     .pn_CreateLogin.Enabled = True
                     .licence_box_1.Enabled = False
@@ -72,7 +72,7 @@ Public Module Hlavni
                     .licence_box_3.Enabled = False
                     .licence_box_4.Enabled = False
                     .Login_box.Enabled = True
-                Case Licence.LicenceList.True_Lic
+                Case Licence.LicenceList.Individual
                     .t_no_license.Visible = False
                     .pn_CreateLogin.Enabled = True
                     .licence_box_1.Enabled = False
@@ -80,10 +80,10 @@ Public Module Hlavni
                     .licence_box_3.Enabled = False
                     .licence_box_4.Enabled = False
                     .Login_box.Enabled = True
-                Case Licence.LicenceList.Programmer
+                Case Licence.LicenceList.Domain
                     .t_no_license.Visible = False
                     .pn_CreateLogin.Enabled = True
-                    ' The Programmer tier hides licence and PC management. It also replaces the
+                    ' The Domain tier hides licence and PC management. It also replaces the
                     ' tier name set above with domain_text.
                     .TabPage3.Visible = False
                     .Login_box.Visible = False
@@ -552,6 +552,22 @@ Public Module Hlavni
             Return False
         End If
 
+    End Function
+
+    ''' <summary>
+    ''' Hands a published version newer than vr to NovaVerze, on the thread of the window that owns
+    ''' it. A failed fetch or a text that is not a version ends quietly.
+    ''' </summary>
+    Public Async Function CheckForUpdatesAsync(vr As String, NovaVerze As Action(Of String)) As Task
+        Dim web As String = Await DTB.ZiskejVerziAsync()
+        Dim nova As Version = Nothing
+        If web Is Nothing OrElse Not Version.TryParse(web, nova) OrElse nova <= New Version(vr) Then Return
+        Dim okno = TryCast(NovaVerze.Target, Control)
+        If okno IsNot Nothing Then
+            okno.Invoke(NovaVerze, web)
+        Else
+            NovaVerze(web)
+        End If
     End Function
 
 #End Region

@@ -85,7 +85,6 @@ Partial Class frmEmail
         ' 
         Login_kode.Location = New Point(6, 69)
         Login_kode.Name = "Login_kode"
-        Login_kode.PlaceholderText = "code from email"
         Login_kode.Size = New Size(224, 25)
         Login_kode.TabIndex = 4
         Login_kode.Tag = "hol_2"
@@ -94,7 +93,6 @@ Partial Class frmEmail
         ' 
         Login_email.Location = New Point(6, 35)
         Login_email.Name = "Login_email"
-        Login_email.PlaceholderText = "enter your email"
         Login_email.Size = New Size(224, 25)
         Login_email.TabIndex = 3
         Login_email.Tag = "hol_1"

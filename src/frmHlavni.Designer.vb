@@ -293,7 +293,6 @@ Partial Class frmHlavni
         Me.txtTag.Location = New System.Drawing.Point(284, 39)
         Me.txtTag.Name = "txtTag"
         Me.txtTag.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
-        Me.txtTag.PlaceholderText = "Použijte 'načíst tag'"
         Me.txtTag.Size = New System.Drawing.Size(215, 25)
         Me.txtTag.TabIndex = 26
         Me.txtTag.Tag = "hol_3"
@@ -429,7 +428,6 @@ Partial Class frmHlavni
         '
         Me.code_1.Location = New System.Drawing.Point(6, 191)
         Me.code_1.Name = "code_1"
-        Me.code_1.PlaceholderText = "code from email"
         Me.code_1.Size = New System.Drawing.Size(224, 25)
         Me.code_1.TabIndex = 4
         Me.code_1.Tag = "hol_2"
@@ -438,7 +436,6 @@ Partial Class frmHlavni
         '
         Me.email_1.Location = New System.Drawing.Point(6, 157)
         Me.email_1.Name = "email_1"
-        Me.email_1.PlaceholderText = "enter your email"
         Me.email_1.Size = New System.Drawing.Size(224, 25)
         Me.email_1.TabIndex = 3
         Me.email_1.Tag = "hol_1"
@@ -506,7 +503,6 @@ Partial Class frmHlavni
         '
         Me.email_3.Location = New System.Drawing.Point(6, 158)
         Me.email_3.Name = "email_3"
-        Me.email_3.PlaceholderText = "enter your email"
         Me.email_3.Size = New System.Drawing.Size(224, 25)
         Me.email_3.TabIndex = 8
         Me.email_3.Tag = "hol_1"
@@ -515,7 +511,6 @@ Partial Class frmHlavni
         '
         Me.code_3.Location = New System.Drawing.Point(6, 192)
         Me.code_3.Name = "code_3"
-        Me.code_3.PlaceholderText = "code from email"
         Me.code_3.Size = New System.Drawing.Size(224, 25)
         Me.code_3.TabIndex = 7
         Me.code_3.Tag = "hol_2"
@@ -570,7 +565,6 @@ Partial Class frmHlavni
         '
         Me.email_2.Location = New System.Drawing.Point(6, 158)
         Me.email_2.Name = "email_2"
-        Me.email_2.PlaceholderText = "enter your email"
         Me.email_2.Size = New System.Drawing.Size(224, 25)
         Me.email_2.TabIndex = 8
         Me.email_2.Tag = "hol_1"
@@ -579,7 +573,6 @@ Partial Class frmHlavni
         '
         Me.code_2.Location = New System.Drawing.Point(6, 192)
         Me.code_2.Name = "code_2"
-        Me.code_2.PlaceholderText = "code from email"
         Me.code_2.Size = New System.Drawing.Size(224, 25)
         Me.code_2.TabIndex = 7
         Me.code_2.Tag = "hol_2"
@@ -635,7 +628,6 @@ Partial Class frmHlavni
         '
         Me.email_4.Location = New System.Drawing.Point(6, 158)
         Me.email_4.Name = "email_4"
-        Me.email_4.PlaceholderText = "enter your email"
         Me.email_4.Size = New System.Drawing.Size(224, 25)
         Me.email_4.TabIndex = 8
         Me.email_4.Tag = "hol_1"
@@ -644,7 +636,6 @@ Partial Class frmHlavni
         '
         Me.code_4.Location = New System.Drawing.Point(6, 192)
         Me.code_4.Name = "code_4"
-        Me.code_4.PlaceholderText = "code from email"
         Me.code_4.Size = New System.Drawing.Size(224, 25)
         Me.code_4.TabIndex = 7
         Me.code_4.Tag = "hol_2"
@@ -1025,7 +1016,6 @@ Partial Class frmHlavni
         '
         Me.Login_kode.Location = New System.Drawing.Point(6, 104)
         Me.Login_kode.Name = "Login_kode"
-        Me.Login_kode.PlaceholderText = "code from email"
         Me.Login_kode.Size = New System.Drawing.Size(224, 25)
         Me.Login_kode.TabIndex = 4
         Me.Login_kode.Tag = "hol_2"
@@ -1034,7 +1024,6 @@ Partial Class frmHlavni
         '
         Me.Login_email.Location = New System.Drawing.Point(6, 70)
         Me.Login_email.Name = "Login_email"
-        Me.Login_email.PlaceholderText = "enter your email"
         Me.Login_email.Size = New System.Drawing.Size(224, 25)
         Me.Login_email.TabIndex = 3
         Me.Login_email.Tag = "hol_1"
@@ -1087,7 +1076,6 @@ Partial Class frmHlavni
         Me.txtAppPass.Location = New System.Drawing.Point(9, 22)
         Me.txtAppPass.Name = "txtAppPass"
         Me.txtAppPass.PasswordChar = Global.Microsoft.VisualBasic.ChrW(42)
-        Me.txtAppPass.PlaceholderText = "enter password"
         Me.txtAppPass.Size = New System.Drawing.Size(221, 25)
         Me.txtAppPass.TabIndex = 10
         Me.txtAppPass.Tag = "hol_4"

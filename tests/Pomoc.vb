@@ -1,0 +1,176 @@
+Imports System.Net
+Imports System.Reflection
+Imports System.Text
+Imports System.Threading
+
+''' <summary>
+''' Pomocník testů: každý test běží na vlastním vlákně (vlastní výchozí instance frmHlavni) nad
+''' prázdnými soubory v pracovní složce; na dialogy odpovídá test.
+''' </summary>
+Public Module Pomoc
+    Public Const Data As String = "C:\ProgramData\WinTagEnter"
+    Public Texty As New List(Of String)
+    Public Odpovedi As New Queue(Of MsgBoxResult)
+    Public Hesla As New Queue(Of String)
+    Public NaFormular As Action(Of Form)
+    Private hotove As New HashSet(Of Form)
+
+    Public Function Okno() As frmHlavni
+        Return Global.WinTagEnter.My.MyProject.Forms.frmHlavni
+    End Function
+
+    ''' <summary>Runs the test body on a new thread with clean files, and answers the dialogs.</summary>
+    Public Sub Spust(telo As Action)
+        If Directory.Exists(Data) Then Directory.Delete(Data, True)
+        Directory.CreateDirectory(Data)
+        Dim nastaveni = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "WinTagEnter")
+        If Directory.Exists(nastaveni) Then Directory.Delete(nastaveni, True)
+        SettingsManager.Settings = Nothing
+        Hlavni.MyLicence = Nothing
+        Hlavni.MyLogins = New List(Of LoginList)
+        Hlavni.MyPcs = New List(Of PcItem)
+        Texty.Clear() : Odpovedi.Clear() : Hesla.Clear() : hotove.Clear()
+        NaFormular = Nothing
+        Environment.SetEnvironmentVariable("WINTAGENTER_SERVER", "http://127.0.0.1:9")
+        Dim chyba As Exception = Nothing
+        Dim vlakno As New Thread(Sub()
+                                     Dim t As New System.Windows.Forms.Timer With {.Interval = 30}
+                                     AddHandler t.Tick, AddressOf Odpovez
+                                     t.Start()
+                                     Try
+                                         telo()
+                                     Catch ex As Exception
+                                         chyba = ex
+                                     End Try
+                                     t.Stop()
+                                     For Each f In Application.OpenForms.Cast(Of Form).ToList()
+                                         f.Dispose()
+                                     Next
+                                 End Sub)
+        vlakno.SetApartmentState(ApartmentState.STA)
+        vlakno.Start()
+        vlakno.Join()
+        If chyba IsNot Nothing Then Throw New Exception(chyba.ToString())
+    End Sub
+
+    Private Sub Odpovez(sender As Object, e As EventArgs)
+        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+            If Not f.Visible OrElse hotove.Contains(f) Then Continue For
+            If TypeOf f Is frmMyMsgbox Then
+                Dim m = CType(f, frmMyMsgbox)
+                Texty.Add(m._text)
+                m._return = If(Odpovedi.Count > 0, Odpovedi.Dequeue(), MsgBoxResult.Ok)
+                hotove.Add(f)
+                m.Close()
+            ElseIf TypeOf f Is frmLock Then
+                Dim l = CType(f, frmLock)
+                hotove.Add(f)
+                Dim heslo = Hesla.Dequeue()
+                If heslo Is Nothing Then
+                    l.Close()
+                Else
+                    l.TextBox1.Text = heslo
+                    l.btAppUnLock.PerformClick()
+                End If
+            ElseIf NaFormular IsNot Nothing AndAlso Not TypeOf f Is frmHlavni Then
+                hotove.Add(f)
+                NaFormular(f)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>The start as Program.Main does it, with Show in place of Application.Run.</summary>
+    Public Function Otevri() As frmHlavni
+        SettingsManager.LoadSettings()
+        Lang.PrepnoutJazyk(SettingsManager.Settings.UserLang)
+        Okno.Show()
+        Cekej(Function() Okno.Visible)
+        Return Okno()
+    End Function
+
+    ''' <summary>A licence of the given tier, saved by the program's own SaveLicenceList.</summary>
+    Public Sub Licence(ko As Licence.LicenceList, Optional max As Integer = 5)
+        Hlavni.MyLicence = LicenceModul.NovaLicence()
+        With Hlavni.MyLicence
+            .id_product = ko
+            .ko = ko
+            .enabled = True
+            .email = "novak@example.cz"
+            .max_login = max
+            .max_tag = max
+        End With
+        Hlavni.SaveLicenceList()
+    End Sub
+
+    Public Sub Cekej(podminka As Func(Of Boolean), Optional ms As Integer = 8000)
+        Dim konec = Date.Now.AddMilliseconds(ms)
+        While Not podminka() AndAlso Date.Now < konec
+            Application.DoEvents()
+            Thread.Sleep(10)
+        End While
+        Assert.True(podminka(), "the awaited state did not come")
+    End Sub
+
+    Public Sub Pockej(ms As Integer)
+        Dim konec = Date.Now.AddMilliseconds(ms)
+        While Date.Now < konec
+            Application.DoEvents()
+            Thread.Sleep(10)
+        End While
+    End Sub
+
+    ''' <summary>Raises a control's event (OnClick, OnMouseClick...) as a user's action does.</summary>
+    Public Sub Udalost(ctrl As Object, metoda As String, Optional args As EventArgs = Nothing)
+        ctrl.GetType().GetMethod(metoda, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(ctrl, {If(args, EventArgs.Empty)})
+    End Sub
+
+    Public Sub Klik(ctrl As Control)
+        Udalost(ctrl, "OnClick")
+    End Sub
+
+    Public Function Pole(Of T)(obj As Object, nazev As String) As T
+        Return CType(obj.GetType().GetField(nazev, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).GetValue(obj), T)
+    End Function
+
+    ''' <summary>
+    ''' The test's own web responder on 127.0.0.1: path (last part) -> status and body. The
+    ''' program is pointed at it by WINTAGENTER_SERVER.
+    ''' </summary>
+    Public Class Responder
+        Implements IDisposable
+        Public ReadOnly Odpovedi As New Dictionary(Of String, (Integer, String))
+        Public ReadOnly Dotazy As New List(Of String)
+        Private ReadOnly listener As New HttpListener()
+
+        Public Sub New()
+            Dim port = New Random().Next(20000, 40000)
+            listener.Prefixes.Add($"http://127.0.0.1:{port}/")
+            listener.Start()
+            Environment.SetEnvironmentVariable("WINTAGENTER_SERVER", $"http://127.0.0.1:{port}")
+            Dim t As New Thread(AddressOf Obsluha) With {.IsBackground = True}
+            t.Start()
+        End Sub
+
+        Private Sub Obsluha()
+            While listener.IsListening
+                Try
+                    Dim ctx = listener.GetContext()
+                    Dim cesta = ctx.Request.Url.AbsolutePath.Split("/"c).Last()
+                    SyncLock Dotazy
+                        Dotazy.Add(cesta & " " & New StreamReader(ctx.Request.InputStream).ReadToEnd())
+                    End SyncLock
+                    Dim odp = If(Odpovedi.ContainsKey(cesta), Odpovedi(cesta), (404, "{""error"":""not_found""}"))
+                    Dim b = Encoding.UTF8.GetBytes(odp.Item2)
+                    ctx.Response.StatusCode = odp.Item1
+                    ctx.Response.OutputStream.Write(b, 0, b.Length)
+                    ctx.Response.Close()
+                Catch
+                End Try
+            End While
+        End Sub
+
+        Public Sub Dispose() Implements IDisposable.Dispose
+            listener.Close()
+        End Sub
+    End Class
+End Module
