@@ -4,8 +4,8 @@
 # Xvfb on :99. Data goes where MONO_IOMAP puts C:\ProgramData: ~/C:/ProgramData/WinTagEnter.
 set -eu
 cd "$(dirname "$0")"
-dotnet build -nologo -v q src/WinTagEnter.vbproj >/dev/null
-dotnet build -nologo -v q stubs/Stubs.vbproj >/dev/null
+dotnet build -nologo -v q -clp:ErrorsOnly src/WinTagEnter.vbproj
+dotnet build -nologo -v q -clp:ErrorsOnly stubs/Stubs.vbproj
 gcc -shared -fPIC -o src/bin/Debug/net48/libuser32.dll.so stubs/user32.c
 if [ -z "${DISPLAY:-}" ]; then Xvfb :99 -screen 0 1024x768x24 >/dev/null 2>&1 & export DISPLAY=:99; sleep 1; fi
 mono stubs/bin/Debug/net48/Stubs.exe server 8087 "${WTE_PUBLISHED:-1.0.10}" &
@@ -13,4 +13,5 @@ server=$!
 trap 'kill $server' EXIT
 exe="$PWD/src/bin/Debug/net48/WinTagEnter.exe"
 cd "$HOME"
+bash "$OLDPWD/stubs/windows-paths.sh"
 WINTAGENTER_SERVER=http://127.0.0.1:8087 MONO_IOMAP=all mono "$exe"

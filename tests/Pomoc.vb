@@ -21,8 +21,11 @@ Public Module Pomoc
 
     ''' <summary>Runs the test body on a new thread with clean files, and answers the dialogs.</summary>
     Public Sub Spust(telo As Action)
-        If Directory.Exists(Data) Then Directory.Delete(Data, True)
-        Directory.CreateDirectory(Data)
+        ' run.sh prepares the temporary home as the working folder (stubs/windows-paths.sh)
+        Directory.SetCurrentDirectory(Environment.GetEnvironmentVariable("HOME"))
+        For Each soubor In {"usk.key", "data.dat", "id.lic", "domain.lic", "test-domain.txt"}
+            File.Delete(Data & "\" & soubor)
+        Next
         Dim nastaveni = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "WinTagEnter")
         If Directory.Exists(nastaveni) Then Directory.Delete(nastaveni, True)
         SettingsManager.Settings = Nothing
@@ -72,6 +75,11 @@ Public Module Pomoc
                     l.TextBox1.Text = heslo
                     l.btAppUnLock.PerformClick()
                 End If
+            ElseIf f.GetType().Name = "MessageBoxForm" Then
+                ' Mono's own MessageBox, shown by MsgBox and MessageBox.Show
+                Texty.Add(Pole(Of String)(f, "msgbox_text"))
+                hotove.Add(f)
+                f.Close()
             ElseIf NaFormular IsNot Nothing AndAlso Not TypeOf f Is frmHlavni Then
                 hotove.Add(f)
                 NaFormular(f)
@@ -89,7 +97,7 @@ Public Module Pomoc
     End Function
 
     ''' <summary>A licence of the given tier, saved by the program's own SaveLicenceList.</summary>
-    Public Sub Licence(ko As Licence.LicenceList, Optional max As Integer = 5)
+    Public Sub DejLicenci(ko As Licence.LicenceList, Optional max As Integer = 5)
         Hlavni.MyLicence = LicenceModul.NovaLicence()
         With Hlavni.MyLicence
             .id_product = ko
