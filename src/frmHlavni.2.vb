@@ -124,7 +124,7 @@ Partial Public Class frmHlavni
                 Select Case AppLocker.UlockApp()
                     Case frmLock.myReturn.canceled
                         Application.Exit()
-                        Exit While
+                        Exit Sub
                     Case frmLock.myReturn.ok
                         enableApp = True
                         Exit While
@@ -214,7 +214,7 @@ Partial Public Class frmHlavni
         ' licence is reset and its data file deleted.
         Task.Run(Sub()
                      Try ' V bloku Try je ošetřeno, že to vždycky projde a nebudou žádné chyby
-                         If Not MyLicence.domain_licence = True AndAlso DTB.GetPcStatus(MyLicence.id_computer).Result Then
+                         If Not If(MyLicence.domain_licence, False) AndAlso DTB.GetPcStatus(MyLicence.id_computer).Result Then
                              MyLicence = NovaLicence()
                              File.Delete("C:\ProgramData\WinTagEnter\data.dat")
                              Hlavni.SaveLicenceList()
@@ -237,7 +237,7 @@ Partial Public Class frmHlavni
         Dim vr As String = Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString()
         lb_Verze.Text = vr
         ' Update checks run only for non-domain licences.
-        If Not MyLicence.domain_licence = True Then
+        If Not If(MyLicence.domain_licence, False) Then
             Task.Run(Sub() Hlavni.CheckForUpdatesAsync(vr, AddressOf NovaVerze))
         End If
 

@@ -597,7 +597,7 @@ Partial Public Class frmHlavni
         If e.RowIndex >= 0 Then
             ' Without a domain licence, a full tag quota blocks copying an entry into the form.
             ' The note gets "_" plus the current row count.
-            If (Not MyLicence.domain_licence) AndAlso (DGV.Rows.Count >= MyLicence.max_tag) Then
+            If (Not If(MyLicence.domain_licence, False)) AndAlso (DGV.Rows.Count >= MyLicence.max_tag) Then
                 Exit Sub
             End If
             Dim selectedLogin As LoginList = DGV.Rows(e.RowIndex).DataBoundItem

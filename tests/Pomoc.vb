@@ -96,6 +96,22 @@ Public Module Pomoc
         Return Okno()
     End Function
 
+    ''' <summary>
+    ''' Program.Main as the user starts it; the window is closed once hotovo() holds (or after 20 s).
+    ''' Returns when the program ends.
+    ''' </summary>
+    Public Sub Start(Optional hotovo As Func(Of Boolean) = Nothing)
+        Dim konec = Date.Now.AddSeconds(20)
+        Dim od As Date? = Nothing
+        ' hotovo() must hold for a while, so that the window closes from the program's own loop,
+        ' not from a dialog's that is just ending
+        AddHandler Application.Idle, Sub()
+                                         If Not If(hotovo?.Invoke(), False) Then od = Nothing Else If od Is Nothing Then od = Date.Now
+                                         If Okno.Visible AndAlso (Date.Now - If(od, Date.MaxValue) > TimeSpan.FromMilliseconds(300) OrElse Date.Now > konec) Then Okno.Close()
+                                     End Sub
+        Program.Main()
+    End Sub
+
     ''' <summary>A licence of the given tier, saved by the program's own SaveLicenceList.</summary>
     Public Sub DejLicenci(ko As Licence.LicenceList, Optional max As Integer = 5)
         Hlavni.MyLicence = LicenceModul.NovaLicence()
@@ -116,7 +132,7 @@ Public Module Pomoc
             Application.DoEvents()
             Thread.Sleep(10)
         End While
-        Assert.True(podminka(), "the awaited state did not come")
+        Assert.True(podminka(), "the awaited state did not come; dialogs: " & String.Join(" | ", Texty))
     End Sub
 
     Public Sub Pockej(ms As Integer)
