@@ -1,4 +1,5 @@
 ''' <summary>Tab 1 and Tab 2: the saved logins, and the rules under them.</summary>
+<Collection("UI")>
 Public Class LoginTests
 
     Private Sub Vypln(f As frmHlavni, jmeno As String, heslo As String, tag As String, popis As String)

@@ -4,7 +4,7 @@ Imports System.Text
 Imports System.Threading
 
 ''' <summary>
-''' Pomocník testů: každý test běží na vlastním vlákně (vlastní výchozí instance frmHlavni) nad
+''' Pomocník testů: testy běží jeden po druhém na jednom vlákně UI nad
 ''' prázdnými soubory v pracovní složce; na dialogy odpovídá test.
 ''' </summary>
 Public Module Pomoc
@@ -14,6 +14,29 @@ Public Module Pomoc
     Public Hesla As New Queue(Of String)
     Public NaFormular As Action(Of Form)
     Private hotove As New HashSet(Of Form)
+
+    ''' <summary>
+    ''' One UI thread for all tests, as the program has one: Mono's WinForms posts async
+    ''' continuations to the first thread that made a control.
+    ''' </summary>
+    Private ReadOnly Prace As New Concurrent.BlockingCollection(Of Action)
+    Private ReadOnly UI As Thread = ZalozUI()
+
+    Public Sub Konec()
+        Prace.CompleteAdding()
+        UI.Join()
+    End Sub
+
+    Private Function ZalozUI() As Thread
+        Dim t As New Thread(Sub()
+                                For Each ukol In Prace.GetConsumingEnumerable()
+                                    ukol()
+                                Next
+                            End Sub) With {.IsBackground = True}
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        Return t
+    End Function
 
     Public Function Okno() As frmHlavni
         Return Global.WinTagEnter.My.MyProject.Forms.frmHlavni
@@ -36,23 +59,23 @@ Public Module Pomoc
         NaFormular = Nothing
         Environment.SetEnvironmentVariable("WINTAGENTER_SERVER", "http://127.0.0.1:9")
         Dim chyba As Exception = Nothing
-        Dim vlakno As New Thread(Sub()
-                                     Dim t As New System.Windows.Forms.Timer With {.Interval = 30}
-                                     AddHandler t.Tick, AddressOf Odpovez
-                                     t.Start()
-                                     Try
-                                         telo()
-                                     Catch ex As Exception
-                                         chyba = ex
-                                     End Try
-                                     t.Stop()
-                                     For Each f In Application.OpenForms.Cast(Of Form).ToList()
-                                         f.Dispose()
-                                     Next
-                                 End Sub)
-        vlakno.SetApartmentState(ApartmentState.STA)
-        vlakno.Start()
-        vlakno.Join()
+        Dim hotovo As New ManualResetEventSlim()
+        Prace.Add(Sub()
+                      Dim t As New System.Windows.Forms.Timer With {.Interval = 30}
+                      AddHandler t.Tick, AddressOf Odpovez
+                      t.Start()
+                      Try
+                          telo()
+                      Catch ex As Exception
+                          chyba = ex
+                      End Try
+                      t.Dispose()
+                      For Each f In Application.OpenForms.Cast(Of Form).ToList()
+                          f.Dispose()
+                      Next
+                      hotovo.Set()
+                  End Sub)
+        hotovo.Wait()
         If chyba IsNot Nothing Then Throw New Exception(chyba.ToString())
     End Sub
 
@@ -82,7 +105,9 @@ Public Module Pomoc
                 f.Close()
             ElseIf NaFormular IsNot Nothing AndAlso Not TypeOf f Is frmHlavni Then
                 hotove.Add(f)
-                NaFormular(f)
+                ' posted, so that the timer goes on answering the dialogs this one opens
+                Dim okno = f
+                f.BeginInvoke(Sub() NaFormular(okno))
             End If
         Next
     End Sub
@@ -98,19 +123,26 @@ Public Module Pomoc
 
     ''' <summary>
     ''' Program.Main as the user starts it; the window is closed once hotovo() holds (or after 20 s).
-    ''' Returns when the program ends.
+    ''' Returns when the program ends: True when the test closed the window, False when it ended itself.
     ''' </summary>
-    Public Sub Start(Optional hotovo As Func(Of Boolean) = Nothing)
+    Public Function Start(Optional hotovo As Func(Of Boolean) = Nothing) As Boolean
         Dim konec = Date.Now.AddSeconds(20)
         Dim od As Date? = Nothing
+        Dim zavreno = False
         ' hotovo() must hold for a while, so that the window closes from the program's own loop,
         ' not from a dialog's that is just ending
-        AddHandler Application.Idle, Sub()
+        Dim zavri As EventHandler = Sub()
                                          If Not If(hotovo?.Invoke(), False) Then od = Nothing Else If od Is Nothing Then od = Date.Now
-                                         If Okno.Visible AndAlso (Date.Now - If(od, Date.MaxValue) > TimeSpan.FromMilliseconds(300) OrElse Date.Now > konec) Then Okno.Close()
+                                         If Okno.Visible AndAlso (Date.Now - If(od, Date.MaxValue) > TimeSpan.FromMilliseconds(300) OrElse Date.Now > konec) Then
+                                             zavreno = True
+                                             Okno.Close()
+                                         End If
                                      End Sub
+        AddHandler Application.Idle, zavri
         Program.Main()
-    End Sub
+        RemoveHandler Application.Idle, zavri
+        Return zavreno
+    End Function
 
     ''' <summary>A licence of the given tier, saved by the program's own SaveLicenceList.</summary>
     Public Sub DejLicenci(ko As Licence.LicenceList, Optional max As Integer = 5)
@@ -198,3 +230,17 @@ Public Module Pomoc
         End Sub
     End Class
 End Module
+
+''' <summary>All test classes share the one UI thread; it ends after the last test.</summary>
+<CollectionDefinition("UI")>
+Public Class UiKolekce
+    Implements ICollectionFixture(Of KonecUI)
+End Class
+
+Public Class KonecUI
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Pomoc.Konec()
+    End Sub
+End Class

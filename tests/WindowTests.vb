@@ -1,6 +1,7 @@
 Imports System.Drawing
 
 ''' <summary>The window: app lock, tabs, language, theme, domain licence, checks at start, drag.</summary>
+<Collection("UI")>
 Public Class WindowTests
 
     Private Sub Zamek(heslo As String)
@@ -18,12 +19,8 @@ Public Class WindowTests
                       For Each h In pripad.Item1
                           Hesla.Enqueue(h)
                       Next
-                      Dim otevreno = False
                       Dim zacatek = Date.Now
-                      Start(Function()
-                                otevreno = Hesla.Count = 0 AndAlso Application.OpenForms.Count = 1
-                                Return otevreno
-                            End Function)
+                      Dim otevreno = Start(Function() Hesla.Count = 0 AndAlso Application.OpenForms.Count = 1)
                       Assert.Equal(pripad.Item2, Texty)
                       Assert.Equal(pripad.Item3, otevreno)
                       Assert.True((Date.Now - zacatek).TotalSeconds < 15, "the program did not end")
