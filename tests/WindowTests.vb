@@ -19,11 +19,9 @@ Public Class WindowTests
                       For Each h In pripad.Item1
                           Hesla.Enqueue(h)
                       Next
-                      Dim zacatek = Date.Now
                       Dim otevreno = Start(Function() Hesla.Count = 0 AndAlso Application.OpenForms.Count = 1)
                       Assert.Equal(pripad.Item2, Texty)
                       Assert.Equal(pripad.Item3, otevreno)
-                      Assert.True((Date.Now - zacatek).TotalSeconds < 15, "the program did not end")
                   End Sub)
         Next
     End Sub

@@ -12,5 +12,6 @@ dll="$PWD/tests/bin/Debug/net48/WinTagEnter.Tests.dll"
 work=$(mktemp -d)
 cd "$work"
 bash "$OLDPWD/stubs/windows-paths.sh"
-HOME="$work" MONO_IOMAP=all MONO_REGISTRY_PATH="$work/registry" \
+# Mono may hang on shutdown after the summary; the summary line is the result (.ci/run reads it).
+HOME="$work" MONO_IOMAP=all MONO_REGISTRY_PATH="$work/registry" timeout -k 5 240 \
   xvfb-run -a -s "-screen 0 1024x768x24" mono "$runner" "$dll" -parallel none -noappdomain "$@"
