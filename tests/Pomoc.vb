@@ -195,11 +195,20 @@ Public Module Pomoc
     Public Class Responder
         Implements IDisposable
         Public ReadOnly Odpovedi As New Dictionary(Of String, (Integer, String))
-        Public ReadOnly Dotazy As New List(Of String)
+        Private ReadOnly prijate As New List(Of String)
+
+        ''' <summary>The requests so far ("path body"), copied under the lock.</summary>
+        Public ReadOnly Property Dotazy As List(Of String)
+            Get
+                SyncLock prijate
+                    Return prijate.ToList()
+                End SyncLock
+            End Get
+        End Property
         Private ReadOnly listener As New HttpListener()
 
         Public Sub New()
-            Dim port = New Random().Next(20000, 40000)
+            Dim port = New Random(Guid.NewGuid().GetHashCode()).Next(20000, 40000)
             listener.Prefixes.Add($"http://127.0.0.1:{port}/")
             listener.Start()
             Environment.SetEnvironmentVariable("WINTAGENTER_SERVER", $"http://127.0.0.1:{port}")
@@ -212,8 +221,8 @@ Public Module Pomoc
                 Try
                     Dim ctx = listener.GetContext()
                     Dim cesta = ctx.Request.Url.AbsolutePath.Split("/"c).Last()
-                    SyncLock Dotazy
-                        Dotazy.Add(cesta & " " & New StreamReader(ctx.Request.InputStream).ReadToEnd())
+                    SyncLock prijate
+                        prijate.Add(cesta & " " & New StreamReader(ctx.Request.InputStream).ReadToEnd())
                     End SyncLock
                     Dim odp = If(Odpovedi.ContainsKey(cesta), Odpovedi(cesta), (404, "{""error"":""not_found""}"))
                     Dim b = Encoding.UTF8.GetBytes(odp.Item2)
