@@ -4,6 +4,8 @@
 # Xvfb on :99. Data goes where MONO_IOMAP puts C:\ProgramData: ~/C:/ProgramData/WinTagEnter.
 set -eu
 cd "$(dirname "$0")"
+command -v mono >/dev/null && command -v Xvfb >/dev/null && command -v gcc >/dev/null || {
+  apt-get update -qq && DEBIAN_FRONTEND=noninteractive apt-get install -y -qq mono-complete xvfb xauth gcc >/dev/null; }
 dotnet build -nologo -v q -clp:ErrorsOnly src/WinTagEnter.vbproj
 dotnet build -nologo -v q -clp:ErrorsOnly stubs/Stubs.vbproj
 gcc -shared -fPIC -o src/bin/Debug/net48/libuser32.dll.so stubs/user32.c

@@ -185,9 +185,9 @@ Public Class frmFaktura
             ' This form is hidden, not closed, so its Closed handler does not bring back frmHlavni
             ' while the payment form is open.
             Me.Hide()
-            ' ShowDialog blocks until the payment form closes, and this form stays hidden
-            ' afterwards.
+            ' ShowDialog blocks until the payment form closes; then this form closes too.
             newFrm.ShowDialog()
+            Me.Close()
 
         Else
             MsgBox(LNG("msg_34"), vbCritical)

@@ -587,6 +587,7 @@ Partial Public Class frmHlavni
             Dim res As MsgBoxResult = MyMsgBoxM.MyMsgBox(String.Format(LNG("msg_27"), login.TagNote), vbQuestion + vbYesNo, "WinTagEnter")
             If res = vbYes Then
                 MyLogins.Remove(login)
+                CType(Me.DGV.BindingContext(MyLogins), CurrencyManager).Refresh()
                 SaveLoginList(MyLogins)
                 NastavDGVdata()
             End If

@@ -58,7 +58,8 @@ Public Class LicenceTests
                                    End Sub
                       f.code_2.Text = "123456"
                       Klik(f.aktivovat_2)
-                      Cekej(Function() platba <> "" AndAlso f.Visible)
+                      ' the billing form closes with the payment form, and the main window works again
+                      Cekej(Function() platba <> "" AndAlso f.Visible AndAlso f.Enabled AndAlso Not Application.OpenForms.OfType(Of frmFaktura).Any())
                       Assert.Equal("novak@example.cz " & String.Format(Lang.LNG("msg_36"), "Basic", 0), faktura)
                       Assert.Equal({Lang.LNG("msg_33")}, Texty)
                       Assert.Contains("2026000001", platba)

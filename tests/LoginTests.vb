@@ -94,11 +94,14 @@ Public Class LoginTests
                       New LoginList With {.Login = "svoboda", .Pass = "b", .Tag = "t2", .TagNote = "druhy"}})
                   Dim f = Otevri()
                   Odpovedi.Enqueue(MsgBoxResult.Yes)
-                  Udalost(f.DGV, "OnCellContentClick", New DataGridViewCellEventArgs(f.DGV.Columns("ColDelete").Index, 0))
-                  Assert.Equal({String.Format(Lang.LNG("msg_27"), "prvni")}, Texty)
-                  Assert.Equal({"svoboda"}, Hlavni.LoadLoginList().Select(Function(x) x.Login))
+                  ' the last row, standing as the grid's current row
+                  f.DGV.CurrentCell = f.DGV.Rows(1).Cells("Login")
+                  Udalost(f.DGV, "OnCellContentClick", New DataGridViewCellEventArgs(f.DGV.Columns("ColDelete").Index, 1))
+                  Assert.Equal({String.Format(Lang.LNG("msg_27"), "druhy")}, Texty)
+                  Assert.Equal({"novak"}, Hlavni.LoadLoginList().Select(Function(x) x.Login))
+                  Assert.Equal(1, f.DGV.Rows.Count)
                   Udalost(f.DGV, "OnCellDoubleClick", New DataGridViewCellEventArgs(0, 0))
-                  Assert.Equal("svoboda b druhy_1", $"{f.txtJmeno.Text} {f.txtHeslo.Text} {f.txtPopis.Text}")
+                  Assert.Equal("novak a prvni_1", $"{f.txtJmeno.Text} {f.txtHeslo.Text} {f.txtPopis.Text}")
                   Assert.True(f.Panel2.Visible)
               End Sub)
     End Sub
