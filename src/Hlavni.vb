@@ -394,6 +394,7 @@ Public Module Hlavni
 
             process.Start()
             Dim fullUserName As String = process.StandardOutput.ReadLine().Trim()
+            process.Dispose()
 
             ' Pokud prázdný výstup, vrátíme Nothing
             If String.IsNullOrEmpty(fullUserName) Then Return Nothing

@@ -82,10 +82,10 @@ Public Class Lang
         ' method not exists for other controls
         For Each ctrl As Control In parent.Controls
             ' This second pass covers only direct children of parent. It sets nadpis from the Name
-            ' key, then calls JazykChange.
+            ' key where there is one, then calls JazykChange.
             If TypeOf ctrl Is MyTabSelect Then
                 Dim ts As MyTabSelect = CType(ctrl, MyTabSelect)
-                ts.nadpis = LNG(ts.Name)
+                If Not String.IsNullOrEmpty(LNG(ts.Name)) Then ts.nadpis = LNG(ts.Name)
                 ts.JazykChange()
             End If
         Next

@@ -51,7 +51,9 @@ Public Class MyTabSelect
         'nadpis
         t_nadpis.Text = nadpis
         t_nadpis.ForeColor = If(_isActive, Color.FromArgb(0, 170, 230), Color.FromArgb(200, 200, 200))
+        Dim oldFont As Font = t_nadpis.Font
         t_nadpis.Font = New Font(t_nadpis.Font, If(_isActive, FontStyle.Bold, FontStyle.Regular))
+        oldFont.Dispose()
 
     End Sub
 

@@ -134,7 +134,9 @@ Public Class frmFaktura
 
         ' There is no title bar, so the caption text set in Load is drawn onto the form here. Text
         ' longer than the 300x40 box is wrapped or clipped.
-        e.Graphics.DrawString(Text, New Font("Segoe UI", 14), New SolidBrush(Color.FromArgb(29, 135, 178)), rec1)
+        Using titleFont As New Font("Segoe UI", 14), titleBrush As New SolidBrush(Color.FromArgb(29, 135, 178))
+            e.Graphics.DrawString(Text, titleFont, titleBrush, rec1)
+        End Using
 
     End Sub
 

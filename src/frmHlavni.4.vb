@@ -194,15 +194,16 @@ Partial Public Class frmHlavni
         End If
 
         If MyMsgBoxM.MyMsgBox(Lang.LNG("msg_48"), MsgBoxStyle.Question + MsgBoxStyle.OkCancel, "Nastavení hesla") = MsgBoxResult.Ok Then
-            ' The new password is stored before verification. On any result other than ok, it is
-            ' reset to empty and saved, which also removes any password that was set before.
+            ' The new password is stored before verification. On any result other than ok, the
+            ' password that was set before is put back and saved.
+            Dim oldPass As String = MyLicence.AppLockPassword
             MyLicence.AppLockPassword = txtAppPass.Text
             Select Case AppLocker.PassVerify()
                 Case frmLock.myReturn.ok
                     SaveLicenceList()
                 Case Else
                     MyMsgBoxM.MyMsgBox("Hesla se neshodují", MsgBoxStyle.Critical, "WinTagEnter")
-                    MyLicence.AppLockPassword = ""
+                    MyLicence.AppLockPassword = oldPass
                     SaveLicenceList()
                     txtAppPass.Text = ""
                     Exit Sub

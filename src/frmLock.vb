@@ -65,7 +65,9 @@ Public Class frmLock
 
     Private Sub ME_Paint(sender As Object, e As PaintEventArgs) Handles MyBase.Paint
         With e.Graphics
-            .DrawString(_nadpis, New Font("Segoe UI", 10, FontStyle.Bold), New SolidBrush(Color.FromArgb(29, 135, 178)), rect_nadpis)
+            Using titleFont As New Font("Segoe UI", 10, FontStyle.Bold), titleBrush As New SolidBrush(Color.FromArgb(29, 135, 178))
+                .DrawString(_nadpis, titleFont, titleBrush, rect_nadpis)
+            End Using
 
 
             If _icon IsNot Nothing Then .DrawImage(_icon, rect_image)

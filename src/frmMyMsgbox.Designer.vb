@@ -41,9 +41,9 @@ Partial Class frmMyMsgbox
         'pnButtons
         '
         Me.pnButtons.BackColor = System.Drawing.Color.Transparent
-        Me.pnButtons.Location = New System.Drawing.Point(124, 145)
+        Me.pnButtons.Location = New System.Drawing.Point(80, 145)
         Me.pnButtons.Name = "pnButtons"
-        Me.pnButtons.Size = New System.Drawing.Size(276, 43)
+        Me.pnButtons.Size = New System.Drawing.Size(320, 43)
         Me.pnButtons.TabIndex = 2
         '
         'frmMyMsgbox

@@ -24,6 +24,7 @@ Public Class frmMyMsgbox
     Private bt_no As New Button With {.Tag = MsgBoxResult.No, .Text = "Ne"}
     Private bt_abort As New Button With {.Tag = MsgBoxResult.Abort, .Text = "Abort"}
     Private bt_retry As New Button With {.Tag = MsgBoxResult.Retry, .Text = "Retry"}
+    Private bt_ignore As New Button With {.Tag = MsgBoxResult.Ignore, .Text = "Ignore"}
 
 
     Private _icon As Image
@@ -43,6 +44,7 @@ Public Class frmMyMsgbox
         AddHandler bt_no.Click, AddressOf Button_Click
         AddHandler bt_abort.Click, AddressOf Button_Click
         AddHandler bt_retry.Click, AddressOf Button_Click
+        AddHandler bt_ignore.Click, AddressOf Button_Click
     End Sub
 
     Private Sub ME_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -81,8 +83,9 @@ Public Class frmMyMsgbox
         Dim gfx = e.Graphics
 
         ' The title colour is fixed for every theme; only the body text uses the theme brush.
-        gfx.DrawString(_nadpis, New Font("Segoe UI", 10, FontStyle.Bold),
-                       New SolidBrush(Color.FromArgb(29, 135, 178)), rect_nadpis)
+        Using titleFont As New Font("Segoe UI", 10, FontStyle.Bold), titleBrush As New SolidBrush(Color.FromArgb(29, 135, 178))
+            gfx.DrawString(_nadpis, titleFont, titleBrush, rect_nadpis)
+        End Using
 
         gfx.DrawString(Me._text, Me.Font, brush, rect_text)
 
@@ -151,7 +154,7 @@ Public Class frmMyMsgbox
         ElseIf buttonStyle = MsgBoxStyle.RetryCancel Then
             AddButtons(bt_retry, bt_cancel)
         ElseIf buttonStyle = MsgBoxStyle.AbortRetryIgnore Then
-            AddButtons(bt_abort, bt_retry)
+            AddButtons(bt_abort, bt_retry, bt_ignore)
         ElseIf (Me._style And MsgBoxStyle.ApplicationModal) = 0 Then
             AddButtons(bt_ok)
         Else
@@ -162,15 +165,14 @@ Public Class frmMyMsgbox
 
     Private Sub AddButtons(ParamArray btns() As Button)
         For Each b In btns
-            AddHandler b.Click, AddressOf Button_Click
             Me.pnButtons.Controls.Add(b)
         Next
         LayoutButtons()
     End Sub
 
     Private Sub LayoutButtons()
-        ' Buttons go right to left in Controls order with 10 px gaps; in the 276 px panel the
-        ' first lands at x 166, the second at x 66.
+        ' Buttons go right to left in Controls order with 10 px gaps; in the 320 px panel the
+        ' first lands at x 210, the second at x 110, the third at x 10.
         Dim x As Integer = pnButtons.Width - 10
         For Each b As Button In pnButtons.Controls
             b.Size = New Size(90, 32)

@@ -71,12 +71,13 @@ Public Class frmPlatba
         $"X-VS:{kupec_vs}*" &
         $"MSG:{product.Item2}"
 
-        Dim qrGenerator As New QRCodeGenerator
-        Dim qrCodeData As QRCodeData = qrGenerator.CreateQrCode(paymentString, QRCodeGenerator.ECCLevel.M)
-        Dim qrCode As New QRCode(qrCodeData)
+        Using qrGenerator As New QRCodeGenerator,
+              qrCodeData As QRCodeData = qrGenerator.CreateQrCode(paymentString, QRCodeGenerator.ECCLevel.M),
+              qrCode As New QRCode(qrCodeData)
 
-        ' 20 pixels per QR module.
-        Return qrCode.GetGraphic(20)
+            ' 20 pixels per QR module.
+            Return qrCode.GetGraphic(20)
+        End Using
     End Function
 
     Private Sub pnClose_Click(sender As Object, e As EventArgs) Handles pnClose.Click
@@ -106,12 +107,16 @@ Public Class frmPlatba
     Private Sub Form2_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         ' Definiční obdélník pro text
         Dim textRect As New Rectangle(180, 60, 300, 40) ' Vytvoření obdélníku, kde se vykreslí text
-        e.Graphics.DrawString(Text, New Font("Segoe UI", 14), New SolidBrush(Color.FromArgb(CInt(29), CInt(135), CInt(178))), textRect)
+        Using titleFont As New Font("Segoe UI", 14), titleBrush As New SolidBrush(Color.FromArgb(CInt(29), CInt(135), CInt(178)))
+            e.Graphics.DrawString(Text, titleFont, titleBrush, textRect)
+        End Using
     End Sub
     Private Sub ME_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
         ' Definiční obdélník pro text
         Dim textRect As New Rectangle(180, 60, 300, 40) ' Vytvoření obdélníku, kde se vykreslí text
-        e.Graphics.DrawString(Me.Text, New Font("Segoe UI", 14), New SolidBrush(Color.FromArgb(CInt(29), CInt(135), CInt(178))), textRect)
+        Using titleFont As New Font("Segoe UI", 14), titleBrush As New SolidBrush(Color.FromArgb(CInt(29), CInt(135), CInt(178)))
+            e.Graphics.DrawString(Me.Text, titleFont, titleBrush, textRect)
+        End Using
     End Sub
 
     ''' <summary>

@@ -90,12 +90,27 @@ Public Class WindowTests
                   Hesla.Enqueue("heslo12")
                   f.txtAppPass.Text = "heslo12" : Klik(f.btAppLock)
                   Assert.Equal("heslo12", Hlavni.LoadLicence().AppLockPassword)
+                  Hesla.Enqueue("jine12")
+                  f.txtAppPass.Text = "nove12" : Klik(f.btAppLock)
+                  Assert.Equal("heslo12", Hlavni.LoadLicence().AppLockPassword)
                   f.txtAppPass.Text = "" : Klik(f.btAppLock)
                   Assert.Equal("", Hlavni.LoadLicence().AppLockPassword)
-                  Hesla.Enqueue("jine12")
-                  f.txtAppPass.Text = "heslo12" : Klik(f.btAppLock)
-                  Assert.Equal("", Hlavni.LoadLicence().AppLockPassword)
-                  Assert.Equal({"msg_44", "msg_46", "msg_48", "msg_47", "msg_45", "msg_48"}.Select(Function(k) Lang.LNG(k)).Concat({"Hesla se neshodují"}), Texty)
+                  Assert.Equal({"msg_44", "msg_46", "msg_48", "msg_47", "msg_48"}.Select(Function(k) Lang.LNG(k)).Concat({"Hesla se neshodují", Lang.LNG("msg_45")}), Texty)
+              End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Okno_zpravy_ukaze_cela_tri_tlacitka()
+        Spust(Sub()
+                  For Each styl In {MsgBoxStyle.AbortRetryIgnore, MsgBoxStyle.YesNoCancel}
+                      Dim m As New frmMyMsgbox With {._style = styl}
+                      m.Show()
+                      Dim tlacitka = m.pnButtons.Controls.Cast(Of Button)().ToList()
+                      Assert.Equal(3, tlacitka.Count)
+                      Assert.All(tlacitka, Sub(b) Assert.True(b.Left >= 0 AndAlso b.Right <= m.pnButtons.Width))
+                      tlacitka.Last().PerformClick()
+                      Assert.Equal(If(styl = MsgBoxStyle.YesNoCancel, MsgBoxResult.Cancel, MsgBoxResult.Ignore), m._return)
+                  Next
               End Sub)
     End Sub
 
