@@ -463,14 +463,14 @@ Public Module DTB
             ' The version is fetched from a fixed address, separate from the function endpoints
             ' above.
             Dim response = Await client.GetAsync("https://updates.example/downloads/version.txt")
-            Dim responseJson = Await response.Content.ReadAsStringAsync()
+            Dim responseBody = Await response.Content.ReadAsStringAsync()
 
             If Not response.IsSuccessStatusCode Then
                 returnVerze = Nothing
             Else
                 ' The body is returned trimmed of surrounding whitespace and newlines, with no
                 ' check of its format. Nothing means the fetch failed.
-                returnVerze = responseJson.Trim
+                returnVerze = responseBody.Trim
             End If
         Catch
             returnVerze = Nothing

@@ -98,27 +98,27 @@ Module RFID
             If enumKey Is Nothing Then Return result
 
             ' The walk goes three levels deep: bus enumerator, device ID, then instance.
-            For Each vidpidKeyName In enumKey.GetSubKeyNames()
-                Dim vidpidKey = enumKey.OpenSubKey(vidpidKeyName)
-                If vidpidKey Is Nothing Then Continue For
+            For Each busName In enumKey.GetSubKeyNames()
+                Dim busKey = enumKey.OpenSubKey(busName)
+                If busKey Is Nothing Then Continue For
 
-                For Each instanceName In vidpidKey.GetSubKeyNames()
-                    If Not regex.IsMatch(instanceName) Then Continue For
+                For Each deviceIdName In busKey.GetSubKeyNames()
+                    If Not regex.IsMatch(deviceIdName) Then Continue For
 
-                    Dim instanceKey = vidpidKey.OpenSubKey(instanceName)
-                    If instanceKey Is Nothing Then Continue For
+                    Dim deviceKey = busKey.OpenSubKey(deviceIdName)
+                    If deviceKey Is Nothing Then Continue For
 
-                    For Each reginstName In instanceKey.GetSubKeyNames()
-                        Dim reginstKey = instanceKey.OpenSubKey(reginstName)
-                        If reginstKey Is Nothing Then Continue For
+                    For Each instanceName In deviceKey.GetSubKeyNames()
+                        Dim instanceKey = deviceKey.OpenSubKey(instanceName)
+                        If instanceKey Is Nothing Then Continue For
 
-                        Dim deviceParamsKey = reginstKey.OpenSubKey("Device Parameters")
+                        Dim deviceParamsKey = instanceKey.OpenSubKey("Device Parameters")
                         If deviceParamsKey Is Nothing Then Continue For
 
                         Dim portName = TryCast(deviceParamsKey.GetValue("PortName"), String)
                         ' ParentIdPrefix becomes the reader's SerialNumber and may be Nothing.
-                        Dim parentIdPrefix = TryCast(reginstKey.GetValue("ParentIdPrefix"), String)
-                        Dim description = TryCast(reginstKey.GetValue("FriendlyName"), String)
+                        Dim parentIdPrefix = TryCast(instanceKey.GetValue("ParentIdPrefix"), String)
+                        Dim description = TryCast(instanceKey.GetValue("FriendlyName"), String)
                         ' Instances without a PortName are skipped.
                         If Not String.IsNullOrEmpty(portName) Then
                             result.Add((portName, parentIdPrefix, description))

@@ -128,7 +128,7 @@ Public Class frmEmail
         End If
     End Sub
 
-    Private Async Sub sendcode_5_Click(sender As Object, e As EventArgs) Handles sendcode.Click
+    Private Async Sub sendcode_Click(sender As Object, e As EventArgs) Handles sendcode.Click
         ' A disabled e-mail field means a code was already sent, so a second request is ignored.
         If Login_email.Enabled Then
             If Not IsValidEmail(Login_email.Text) Then
@@ -168,8 +168,8 @@ Public Class frmEmail
             Return
         End If
         Try
-            Dim licences As List(Of PcItem) = Await DTB.GetPcListByToken(Login_kode.Text, Login_email.Text)
-            If licences Is Nothing Then
+            Dim pcs As List(Of PcItem) = Await DTB.GetPcListByToken(Login_kode.Text, Login_email.Text)
+            If pcs Is Nothing Then
                 MyMsgBoxM.MyMsgBox(Lang.LNG("msg_28"), MsgBoxStyle.Exclamation, Lang.LNG("Error"))
                 Return
             End If

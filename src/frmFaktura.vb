@@ -60,7 +60,7 @@ Public Class frmFaktura
         Me.BackgroundImage = img
     End Sub
 
-    Private Sub Form2_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub ME_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' nastavení stylu okna
         ApplyStyle(Me)
@@ -152,7 +152,7 @@ Public Class frmFaktura
     End Sub
 
 
-    Private Async Sub Button2_Click(sender As Object, e As EventArgs) Handles regButon.Click
+    Private Async Sub regButon_Click(sender As Object, e As EventArgs) Handles regButon.Click
 
         ' kotnrola formulare
         For Each ctrl As Control In Me.Controls

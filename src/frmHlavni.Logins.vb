@@ -433,7 +433,7 @@ Partial Public Class frmHlavni
     ''' DataReceived is raised from OnDataReceived, which runs on the serial port's worker thread.
     ''' Controls may only be touched on the UI thread, hence the Invoke.
     ''' </summary>
-    Public Sub manager_DataReceived(data As String) Handles Me.DataReceived
+    Public Sub frmHlavni_DataReceived(data As String) Handles Me.DataReceived
         data = Replace(data, vbCr, "").Trim
         ' Invoke vždy na GUI thread (WinForms form)
         If Me.InvokeRequired Then
@@ -594,7 +594,7 @@ Partial Public Class frmHlavni
         End If
 
     End Sub
-    Private Sub DGV_CellContentDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGV.CellDoubleClick
+    Private Sub DGV_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGV.CellDoubleClick
         If e.RowIndex >= 0 Then
             ' Without a domain licence, a full tag quota blocks copying an entry into the form.
             ' The note gets "_" plus the current row count.

@@ -6,31 +6,28 @@ Imports System.Text.Json
 Partial Public Class frmHlavni
     Inherits System.Windows.Forms.Form
 
-    Private Async Function UnivessalCreateOrder(id_product As Integer) As Task(Of VerifyResponse)
-        Dim georg = FindControlRecursive(Panel3, "licence_box_" & id_product)
+    Private Async Function UniversalCreateOrder(id_product As Integer) As Task(Of VerifyResponse)
+        Dim prodcontrol = FindControlRecursive(Panel3, "licence_box_" & id_product)
 
-        Dim ResultTextBox As TextBox = georg.Controls("email_" & id_product)
-        Dim SendButton As Button = georg.Controls("sendcode_" & id_product)
-
-        Dim CodeTextBox As TextBox = georg.Controls("code_" & id_product)
-        Dim ActivButton As Button = georg.Controls("aktivovat_" & id_product)
+        Dim EmailTextBox As TextBox = prodcontrol.Controls("email_" & id_product)
+        Dim SendButton As Button = prodcontrol.Controls("sendcode_" & id_product)
 
         UIlock(SendButton, True)
-        Dim result = Await DTB.CreateOrder(ResultTextBox.Text)
+        Dim result = Await DTB.CreateOrder(EmailTextBox.Text)
         Try
             ' Only "ok", "already_ordered" and "free_licence_created" store the entered e-mail in
             ' the licence. Other known statuses are returned unchanged for the caller to report.
             Select Case result.status
                 Case "ok"
-                    MyLicence.email = ResultTextBox.Text
+                    MyLicence.email = EmailTextBox.Text
                     SaveLicenceList()
                     Return result
                 Case "already_ordered"
-                    MyLicence.email = ResultTextBox.Text
+                    MyLicence.email = EmailTextBox.Text
                     SaveLicenceList()
                     Return result
                 Case "free_licence_created"
-                    MyLicence.email = ResultTextBox.Text
+                    MyLicence.email = EmailTextBox.Text
                     SaveLicenceList()
                     Return result
                 Case "missing_email"

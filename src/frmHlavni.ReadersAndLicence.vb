@@ -3,7 +3,7 @@ Imports System.IO
 Partial Public Class frmHlavni
     Inherits System.Windows.Forms.Form
 
-    Private Sub DataGridView1_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles DGVpc.CellFormatting
+    Private Sub DGVpc_CellFormatting(sender As Object, e As DataGridViewCellFormattingEventArgs) Handles DGVpc.CellFormatting
         ' Zamezíme spuštění na očekávané chyby
         If e.RowIndex < 0 OrElse e.RowIndex >= DGVpc.Rows.Count Then
             Exit Sub
@@ -76,7 +76,7 @@ Partial Public Class frmHlavni
 
     End Sub
 
-    Private Sub Button3_Click_1(sender As Object, e As EventArgs) Handles bt_rfid.Click
+    Private Sub bt_rfid_Click(sender As Object, e As EventArgs) Handles bt_rfid.Click
         Dim x = RFID.DetectReaders()
         Dim s As String = ""
         If x.Count = 0 Then
@@ -109,7 +109,7 @@ Partial Public Class frmHlavni
 
     End Sub
 
-    Private Sub ToolLicence_Click(sender As Object, e As EventArgs) Handles ToolLicence.DoubleClick
+    Private Sub ToolLicence_DoubleClick(sender As Object, e As EventArgs) Handles ToolLicence.DoubleClick
 
         Dim s = HW_info.GetDomainFingerprint()
         ' A result of "0" means no domain fingerprint was obtained, so nothing is copied to the
@@ -130,7 +130,7 @@ Partial Public Class frmHlavni
         ' moves it to 1, and the other button does nothing.
         If PageRFID < 2 Then
             PageRFID += 1
-            NastavRfideBox()
+            NastavRfidBox()
         End If
 
     End Sub
@@ -139,10 +139,10 @@ Partial Public Class frmHlavni
 
         If PageRFID > 1 Then
             PageRFID -= 1
-            NastavRfideBox()
+            NastavRfidBox()
         End If
     End Sub
-    Private Sub NastavRfideBox()
+    Private Sub NastavRfidBox()
         Select Case PageRFID
             Case 1
                 rfid_3.Visible = False
@@ -164,11 +164,11 @@ Partial Public Class frmHlavni
 
     End Sub
 
-    Private Sub Button5_Click(sender As Object, e As EventArgs) Handles btLogin.Click
+    Private Sub btLogin_Click(sender As Object, e As EventArgs) Handles btLogin.Click
         txtJmeno.Text = Hlavni.ZiskejSpravneUzivatelskeJmeno()
     End Sub
 
-    Private Sub Button5_Click_1(sender As Object, e As EventArgs) Handles btAppLock.Click
+    Private Sub btAppLock_Click(sender As Object, e As EventArgs) Handles btAppLock.Click
 
         If MyLicence.ko = Licence.LicenceList.Free Then
             MyMsgBoxM.MyMsgBox(Lang.LNG("msg_44"), MsgBoxStyle.Exclamation, "WinTagEnter")
@@ -246,7 +246,7 @@ Partial Public Class frmHlavni
                 Else
                     'Vytvoření objednávky a ověření kódu
                     Dim Qres As VerifyResponse
-                    Qres = Await UnivessalCreateOrder(sender.tag)
+                    Qres = Await UniversalCreateOrder(sender.tag)
                     ' Both a new order and an existing order open the invoice dialog. The main
                     ' form stays hidden while the modal dialog is open and is shown again
                     ' afterwards.

@@ -121,7 +121,7 @@ Partial Public Class frmHlavni
             ' Allows up to three wrong passwords. Cancel exits at once, and a third wrong entry
             ' falls through to msg_49 and exit.
             While openapp < 3 AndAlso enableApp = False
-                Select Case AppLocker.UlockApp()
+                Select Case AppLocker.UnlockApp()
                     Case frmLock.myReturn.canceled
                         Application.Exit()
                         Exit Sub

@@ -18,7 +18,7 @@ Public Class frmLock
 
     Public Property _nadpis() As String
     Public Property _label() As String
-    Public Property _buton() As String
+    Public Property _button() As String
     ''' <summary>
     ''' Stays canceled when the dialog is closed through pnClose, because that path never assigns
     ''' it.
@@ -36,28 +36,28 @@ Public Class frmLock
 
 
     Private Sub ME_Load(sender As Object, e As EventArgs) Handles MyBase.Load
-        Dim ater As Image = WinTagEnter.MyImage.MyImage.WTE_06
+        Dim bg As Image = WinTagEnter.MyImage.MyImage.WTE_06
 
         ' Any other theme keeps the WTE_06 background set above and leaves brush unset.
         Select Case MyGraphics.MyActiveLayout.Theme
             Case LayoutTheme.Blue
-                ater = WinTagEnter.MyImage.MyImage.WTE_06
+                bg = WinTagEnter.MyImage.MyImage.WTE_06
 
                 brush = New SolidBrush(Color.White)
             Case LayoutTheme.Light
-                ater = WinTagEnter.MyImage.MyImage.WTE_16
+                bg = WinTagEnter.MyImage.MyImage.WTE_16
 
                 brush = New SolidBrush(Color.Black)
         End Select
 
 
-        BackgroundImage = ater
+        BackgroundImage = bg
         rect_nadpis = New Rectangle(18, 18, 350, 30)
 
         ' Starts just below the title. 18 + 30 = 48 is the bottom edge of rect_nadpis.
         rect_text = New Rectangle(20, 18 + 30, 365, 100)
         lbPass.Text = _label
-        btAppUnLock.Text = _buton
+        btAppUnLock.Text = _button
 
         MyGraphics.ApplyStyle(Me)
     End Sub
@@ -134,7 +134,7 @@ Public Class frmLock
 
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btAppUnLock.Click
+    Private Sub btAppUnLock_Click(sender As Object, e As EventArgs) Handles btAppUnLock.Click
         ' One attempt per dialog. A wrong entry sets nok and closes the form without a retry.
         If TextBox1.Text = Hlavni.MyLicence.AppLockPassword Then
             _return = myReturn.ok
@@ -152,7 +152,7 @@ Public Class frmLock
     Private Sub TextBox1_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox1.KeyDown
         If e.KeyCode = Keys.Enter Then
             ' The click handler does not use its arguments, so passing Nothing for e is fine.
-            Button1_Click(Me, Nothing)
+            btAppUnLock_Click(Me, Nothing)
         End If
     End Sub
 

@@ -103,8 +103,8 @@ Public Class frmPlatba
             pnClose.BackgroundImage = Global.WinTagEnter.WinTagEnter.MyImage.MyImage.WTE_T_02
         End If
     End Sub
-    ' Vykreslení textu přímo v Form2_Paint
-    Private Sub Form2_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+    ' Vykreslení textu přímo v frmPlatba_Paint
+    Private Sub frmPlatba_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         ' Definiční obdélník pro text
         Dim textRect As New Rectangle(180, 60, 300, 40) ' Vytvoření obdélníku, kde se vykreslí text
         Using titleFont As New Font("Segoe UI", 14), titleBrush As New SolidBrush(Color.FromArgb(CInt(29), CInt(135), CInt(178)))
