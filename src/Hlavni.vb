@@ -1,5 +1,4 @@
 Imports System.IO
-Imports System.Runtime.CompilerServices.RuntimeHelpers
 Imports System.Security.Cryptography
 Imports System.Text
 Imports System.Text.Json

@@ -8,7 +8,7 @@ Imports System.Threading
 ''' </summary>
 Public Class Lang
     Public Shared ReadOnly ResourceManager As New ResourceManager("WinTagEnter.Lang", GetType(Lang).Assembly)
-    Private Shared ReadOnly SupportedCultures As String() = {"cz-CZ", "en-US"}
+    Private Shared ReadOnly SupportedCultures As String() = {"cs-CZ", "en-US"}
 
     ''' <summary>
     ''' Returns Nothing for a key missing in the current UI culture and its fallbacks. Callers skip

@@ -56,8 +56,7 @@ Public Class frmFaktura
     Public Sub New()
         InitializeComponent()
 
-        Dim img As System.Drawing.Image = MyImage.MyImage.WTE_03
-        Me.BackgroundImage = img
+        Me.BackgroundImage = MyImage.MyImage.WTE_03
     End Sub
 
     Private Sub ME_Load(sender As Object, e As EventArgs) Handles MyBase.Load

@@ -60,8 +60,7 @@ Partial Public Class frmHlavni
         Dim NewHeight As Integer = HeadHeight + (RowHeight * RowCount) + 1 ' +1 pokud není viditelná vodorovná hrana
         Dim minHeight = HeadHeight + 1
         Dim maxHeight = 318
-        Dim calc As Integer = Math.Max(minHeight, Math.Min(NewHeight, maxHeight))
-        DataG.Height = calc
+        DataG.Height = Math.Max(minHeight, Math.Min(NewHeight, maxHeight))
     End Sub
 
     Private Sub AddDelButToCol(DataG As DataGridView)

@@ -69,16 +69,15 @@ Partial Public Class frmHlavni
     Private Sub pn_top_MouseDown(sender As Object, e As MouseEventArgs) Handles pn_Top.MouseDown
         If e.Button = MouseButtons.Left Then
             ReleaseCapture()
-            ' Releasing the mouse capture and sending a non-client button-down with hit-test 2
-            ' (caption) makes Windows drag the borderless window as if its title bar was pressed.
-            SendMessage(Me.Handle, WM_NCLBUTTONDOWN, 2, 0)
+            ' Releasing the mouse capture and sending a non-client button-down with hit-test HTCAPTION
+            ' makes Windows drag the borderless window as if its title bar was pressed.
+            SendMessage(Me.Handle, WM_NCLBUTTONDOWN, HTCAPTION, 0)
         End If
     End Sub
 
     Public Sub New()
         InitializeComponent()
-        Dim imgTop = MyGraphics.MyActiveLayout.Top_img
-        Me.BackgroundImage = imgTop
+        Me.BackgroundImage = MyGraphics.MyActiveLayout.Top_img
         Hlavni.MyTabList.Add(Panel1)
         Hlavni.MyTabList.Add(Panel2)
         Hlavni.MyTabList.Add(Panel3)
@@ -238,7 +237,7 @@ Partial Public Class frmHlavni
         lb_Verze.Text = vr
         ' Update checks run only for non-domain licences.
         If Not If(MyLicence.domain_licence, False) Then
-            Task.Run(Sub() Hlavni.CheckForUpdatesAsync(vr, AddressOf NovaVerze))
+            Task.Run(Function() Hlavni.CheckForUpdatesAsync(vr, AddressOf NovaVerze))
         End If
 
 

@@ -7,7 +7,6 @@ Imports System.Threading.Thread
 Imports Microsoft.VisualBasic.Logging
 Imports Newtonsoft.Json
 Imports QRCoder
-Imports RFID
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()>
 Partial Public Class frmHlavni

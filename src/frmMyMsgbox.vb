@@ -1,6 +1,5 @@
 Imports System.Net.Mail
 Imports System.Security
-Imports System.Windows.Forms.VisualStyles.VisualStyleElement.Menu
 
 Public Class frmMyMsgbox
     Public Property _style As MsgBoxStyle
@@ -92,7 +91,6 @@ Public Class frmMyMsgbox
         If Me._icon IsNot Nothing Then
             gfx.DrawImage(_icon, rect_image)
         End If
-        gfx = Nothing
     End Sub
     '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''
     '''''''''''''''''''''''''''''''''''''''''''''''''''''''''''''

@@ -52,9 +52,8 @@ Public Class frmPlatba
         ' reads them; a null kupec_info throws here.
         kupec_licence = CType(id_product, Licence.LicenceList)
         Me.Text = String.Format(Lang.LNG("msg_31"), kupec_licence.ToString())
-        Dim qrBitmap As Bitmap = GenerateQrByProduct(id_product)
 
-        PB_QR_1.BackgroundImage = qrBitmap
+        PB_QR_1.BackgroundImage = GenerateQrByProduct(id_product)
 
         ' The text shows kupec_info.price, while the QR amount comes from the Products table.
         RtInfo.Text = String.Format(Text_cz, UcetCz, kupec_vs, UcetIban, kupec_info.price & "CZK")
@@ -107,14 +106,14 @@ Public Class frmPlatba
     Private Sub frmPlatba_Paint(sender As Object, e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         ' Definiční obdélník pro text
         Dim textRect As New Rectangle(180, 60, 300, 40) ' Vytvoření obdélníku, kde se vykreslí text
-        Using titleFont As New Font("Segoe UI", 14), titleBrush As New SolidBrush(Color.FromArgb(CInt(29), CInt(135), CInt(178)))
+        Using titleFont As New Font("Segoe UI", 14), titleBrush As New SolidBrush(Color.FromArgb(29, 135, 178))
             e.Graphics.DrawString(Text, titleFont, titleBrush, textRect)
         End Using
     End Sub
     Private Sub ME_Paint(sender As Object, e As PaintEventArgs) Handles Me.Paint
         ' Definiční obdélník pro text
         Dim textRect As New Rectangle(180, 60, 300, 40) ' Vytvoření obdélníku, kde se vykreslí text
-        Using titleFont As New Font("Segoe UI", 14), titleBrush As New SolidBrush(Color.FromArgb(CInt(29), CInt(135), CInt(178)))
+        Using titleFont As New Font("Segoe UI", 14), titleBrush As New SolidBrush(Color.FromArgb(29, 135, 178))
             e.Graphics.DrawString(Me.Text, titleFont, titleBrush, textRect)
         End Using
     End Sub
