@@ -39,7 +39,7 @@ Partial Class frmFaktura
         Me.billing_ico = New System.Windows.Forms.TextBox()
         Me.Label7 = New System.Windows.Forms.Label()
         Me.regPovinne = New System.Windows.Forms.Label()
-        Me.regButon = New System.Windows.Forms.Button()
+        Me.regButton = New System.Windows.Forms.Button()
         Me.pn_Top = New System.Windows.Forms.Panel()
         Me.pnClose = New System.Windows.Forms.Panel()
         Me.billing_country = New System.Windows.Forms.TextBox()
@@ -191,14 +191,14 @@ Partial Class frmFaktura
         Me.regPovinne.TabIndex = 20
         Me.regPovinne.Text = "* Povinné"
         '
-        'regButon
+        'regButton
         '
-        Me.regButon.Location = New System.Drawing.Point(533, 407)
-        Me.regButon.Name = "regButon"
-        Me.regButon.Size = New System.Drawing.Size(135, 30)
-        Me.regButon.TabIndex = 8
-        Me.regButon.Text = "Pokračovat"
-        Me.regButon.UseVisualStyleBackColor = True
+        Me.regButton.Location = New System.Drawing.Point(533, 407)
+        Me.regButton.Name = "regButton"
+        Me.regButton.Size = New System.Drawing.Size(135, 30)
+        Me.regButton.TabIndex = 8
+        Me.regButton.Text = "Pokračovat"
+        Me.regButton.UseVisualStyleBackColor = True
         '
         'pn_Top
         '
@@ -247,7 +247,7 @@ Partial Class frmFaktura
         Me.Controls.Add(Me.lbPrice)
         Me.Controls.Add(Me.billing_country)
         Me.Controls.Add(Me.pn_Top)
-        Me.Controls.Add(Me.regButon)
+        Me.Controls.Add(Me.regButton)
         Me.Controls.Add(Me.regPovinne)
         Me.Controls.Add(Me.Label7)
         Me.Controls.Add(Me.regIco)
@@ -291,7 +291,7 @@ Partial Class frmFaktura
     Friend WithEvents billing_ico As TextBox
     Friend WithEvents Label7 As Label
     Friend WithEvents regPovinne As Label
-    Friend WithEvents regButon As Button
+    Friend WithEvents regButton As Button
     Friend WithEvents pn_Top As Panel
     Friend WithEvents pnClose As Panel
     Friend WithEvents billing_country As TextBox

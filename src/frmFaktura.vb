@@ -151,7 +151,7 @@ Public Class frmFaktura
     End Sub
 
 
-    Private Async Sub regButon_Click(sender As Object, e As EventArgs) Handles regButon.Click
+    Private Async Sub regButon_Click(sender As Object, e As EventArgs) Handles regButton.Click
 
         ' kotnrola formulare
         For Each ctrl As Control In Me.Controls

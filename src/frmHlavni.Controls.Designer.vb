@@ -52,7 +52,7 @@ Partial Class frmHlavni
     Friend WithEvents Login_kode As TextBox
     Friend WithEvents Login_email As TextBox
     Friend WithEvents Login_login As Button
-    Friend WithEvents Loxin_text As Label
+    Friend WithEvents Login_text As Label
     Friend WithEvents ToolLang As GroupBox
     Friend WithEvents lng_cz As RadioButton
 End Class

@@ -92,7 +92,7 @@ Partial Class frmHlavni
         Me.Login_kode = New System.Windows.Forms.TextBox()
         Me.Login_email = New System.Windows.Forms.TextBox()
         Me.Login_login = New System.Windows.Forms.Button()
-        Me.Loxin_text = New System.Windows.Forms.Label()
+        Me.Login_text = New System.Windows.Forms.Label()
         Me.box_lock = New System.Windows.Forms.GroupBox()
         Me.btAppLock = New System.Windows.Forms.Button()
         Me.txtAppPass = New System.Windows.Forms.TextBox()
@@ -992,7 +992,7 @@ Partial Class frmHlavni
         Me.Login_box.Controls.Add(Me.Login_kode)
         Me.Login_box.Controls.Add(Me.Login_email)
         Me.Login_box.Controls.Add(Me.Login_login)
-        Me.Login_box.Controls.Add(Me.Loxin_text)
+        Me.Login_box.Controls.Add(Me.Login_text)
         Me.Login_box.Font = New System.Drawing.Font("Segoe UI", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.Login_box.ForeColor = System.Drawing.Color.FromArgb(CType(CType(29, Byte), Integer), CType(CType(135, Byte), Integer), CType(CType(178, Byte), Integer))
         Me.Login_box.Location = New System.Drawing.Point(12, 145)
@@ -1039,13 +1039,13 @@ Partial Class frmHlavni
         Me.Login_login.Text = "Potvrdit"
         Me.Login_login.UseVisualStyleBackColor = True
         '
-        'Loxin_text
+        'Login_text
         '
-        Me.Loxin_text.Location = New System.Drawing.Point(6, 21)
-        Me.Loxin_text.Name = "Loxin_text"
-        Me.Loxin_text.Size = New System.Drawing.Size(328, 46)
-        Me.Loxin_text.TabIndex = 1
-        Me.Loxin_text.Text = "Pro správu svých zařízení ověřte svůj email."
+        Me.Login_text.Location = New System.Drawing.Point(6, 21)
+        Me.Login_text.Name = "Login_text"
+        Me.Login_text.Size = New System.Drawing.Size(328, 46)
+        Me.Login_text.TabIndex = 1
+        Me.Login_text.Text = "Pro správu svých zařízení ověřte svůj email."
         '
         'box_lock
         '

@@ -145,7 +145,7 @@ Partial Public Class frmHlavni
         Return True
     End Function
 
-    Private Sub ZaspisUdaju()
+    Private Sub ZapisUdaju()
 
         ' With the Free licence the user confirms first, then EndFree is saved before the entry is
         ' added. From then on BT_SaveLogin_Click refuses further saves, so Free allows one saved
@@ -247,7 +247,7 @@ Partial Public Class frmHlavni
         Try
             If Not KontrolaUdaju() Then Exit Sub
 
-            ZaspisUdaju()
+            ZapisUdaju()
         Finally
             UIlock(sender, False) ' Vždy odemkne
         End Try

@@ -77,13 +77,13 @@ Partial Public Class frmHlavni
     End Sub
 
     Private Sub bt_rfid_Click(sender As Object, e As EventArgs) Handles bt_rfid.Click
-        Dim x = RFID.DetectReaders()
+        Dim readers = RFID.DetectReaders()
         Dim s As String = ""
-        If x.Count = 0 Then
+        If readers.Count = 0 Then
             MyMsgBoxM.MyMsgBox("Nenalezeny žádné", MsgBoxStyle.Exclamation, "WinTagEnter")
             Exit Sub
         End If
-        For Each r In x
+        For Each r In readers
             s += r.FriendlyName & " " & r.Typ.ToString & ControlChars.CrLf
         Next
         MyMsgBoxM.MyMsgBox(s, MsgBoxStyle.Information, "WinTagEnter")
@@ -111,12 +111,12 @@ Partial Public Class frmHlavni
 
     Private Sub ToolLicence_DoubleClick(sender As Object, e As EventArgs) Handles ToolLicence.DoubleClick
 
-        Dim s = HW_info.GetDomainFingerprint()
+        Dim fingerprint = HW_info.GetDomainFingerprint()
         ' A result of "0" means no domain fingerprint was obtained, so nothing is copied to the
         ' clipboard.
-        If s <> "0" Then
-            Clipboard.SetText(s)
-            MyMsgBoxM.MyMsgBox(s & " " & Lang.LNG("msg_51"), MsgBoxStyle.Information, "WinTagEnter")
+        If fingerprint <> "0" Then
+            Clipboard.SetText(fingerprint)
+            MyMsgBoxM.MyMsgBox(fingerprint & " " & Lang.LNG("msg_51"), MsgBoxStyle.Information, "WinTagEnter")
         Else
             MyMsgBoxM.MyMsgBox(Lang.LNG("msg_52"), MsgBoxStyle.Information, "WinTagEnter")
         End If

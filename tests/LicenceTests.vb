@@ -46,10 +46,10 @@ Public Class LicenceTests
                                        If TypeOf okno Is frmFaktura Then
                                            Dim fk = CType(okno, frmFaktura)
                                            faktura = fk.txt_Email.Text & " " & fk.lbPrice.Text
-                                           Klik(fk.regButon)
+                                           Klik(fk.regButton)
                                            fk.billing_name.Text = "Jan Novák" : fk.billing_street.Text = "Dlouhá 1"
                                            fk.billing_city.Text = "Praha" : fk.billing_zip.Text = "11000"
-                                           Klik(fk.regButon)
+                                           Klik(fk.regButton)
                                        ElseIf TypeOf okno Is frmPlatba Then
                                            Dim pl = CType(okno, frmPlatba)
                                            platba = pl.RtInfo.Text & If(pl.PB_QR_1.BackgroundImage IsNot Nothing, "QR", "")
