@@ -151,7 +151,7 @@ Public Class frmFaktura
     End Sub
 
 
-    Private Async Sub regButon_Click(sender As Object, e As EventArgs) Handles regButton.Click
+    Private Async Sub regButton_Click(sender As Object, e As EventArgs) Handles regButton.Click
 
         ' kotnrola formulare
         For Each ctrl As Control In Me.Controls

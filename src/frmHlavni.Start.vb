@@ -69,8 +69,8 @@ Partial Public Class frmHlavni
     Private Sub pn_top_MouseDown(sender As Object, e As MouseEventArgs) Handles pn_Top.MouseDown
         If e.Button = MouseButtons.Left Then
             ReleaseCapture()
-            ' Releasing the mouse capture and sending a non-client button-down with hit-test HTCAPTION
-            ' makes Windows drag the borderless window as if its title bar was pressed.
+            ' Releasing the mouse capture and sending a non-client button-down with hit-test
+            ' HTCAPTION makes Windows drag the borderless window as if its title bar was pressed.
             SendMessage(Me.Handle, WM_NCLBUTTONDOWN, HTCAPTION, 0)
         End If
     End Sub
